@@ -157,8 +157,8 @@ Public Class Form1
             'call PDF create method, pass PDF file path, Excel file path, sheet number, named range name, 
             'printer name, then create PDF from Excel file
             intPages = oPDF.CreatePDFfromExcel(strPDFfile, strSourceFile, 1, _
-            strRngName, strPrinter, "", "", False, False, "Page &P", PDFCreate.AlignType.apCENTER, "&D &T", _
-            PDFCreate.AlignType.apLEFT, 1, 0.5, 0, 1, 0, 0, 1)
+            strRngName, strPrinter, "", "", False, False, "Page &P", PDFCreate.AlignType.pdoAlignCenter, "&D &T", _
+            PDFCreate.AlignType.pdoAlignLeft, 1, 0.5, 0, 1, 0, 0, 1)
             oPDF.GarbageCollect()
             If File.Exists(strPDFfile) Then
                 System.Diagnostics.Process.Start(strPDFfile)
@@ -222,7 +222,7 @@ Public Class Form1
         strSourceFile = AppPath & "\file.txt" 'this file is already created
         Try
             'call PDF create method
-            intPages = oPDF.CreatePDFfromTextFile(strPDFfile, strSourceFile, strPrinter, False, "arial", False, 10, RGB(0, 0, 255), False, False, True, False, PDFCreate.AlignType.apCENTER, 0, 0, 0, 0, False)
+            intPages = oPDF.CreatePDFfromTextFile(strPDFfile, strSourceFile, strPrinter, False, "arial", False, 10, RGB(0, 0, 255), False, False, True, False, PDFCreate.AlignType.pdoAlignCenter, 0, 0, 0, 0, False)
             oPDF.GarbageCollect()
             If File.Exists(strPDFfile) Then
                 System.Diagnostics.Process.Start(strPDFfile)
@@ -304,7 +304,7 @@ Public Class Form1
         Try
             'call PDF create method, pass PDF file path, Excel file path, sheet number array, named range array, 
             'printer name, then create PDF from multiple Excel objects
-            intPages = oPDF.CreatePDFfromMultiExcel(strPDFfile, strSourceFile, intSheet, strRangeName, strPrinter, "", "", False, blnEntireSheet, "Page &P", PDFCreate.AlignType.apCENTER, "&D &T", PDFCreate.AlignType.apLEFT, 1, 0.5, 0, 1, 0, 0, intMultiPages)
+            intPages = oPDF.CreatePDFfromMultiExcel(strPDFfile, strSourceFile, intSheet, strRangeName, strPrinter, "", "", False, blnEntireSheet, "Page &P", PDFCreate.AlignType.pdoAlignCenter, "&D &T", PDFCreate.AlignType.pdoAlignLeft, 1, 0.5, 0, 1, 0, 0, intMultiPages)
             oPDF.GarbageCollect()
             If File.Exists(strPDFfile) Then
                 System.Diagnostics.Process.Start(strPDFfile)
@@ -409,8 +409,8 @@ Public Class Form1
         Try
             'call PDF create method, 
             'create PS file from Excel worksheet
-            oPDF.CreatePSfromExcel(strPSfile(0), strXLfile, 1, strSheet, strPrinter, "", "", False, False, "Page &P", PDFCreate.AlignType.apCENTER, "&D &T", _
-            PDFCreate.AlignType.apLEFT, 1, 0.5, 0, 1, 0, 0, 1)
+            oPDF.CreatePSfromExcel(strPSfile(0), strXLfile, 1, strSheet, strPrinter, "", "", False, False, "Page &P", PDFCreate.AlignType.pdoAlignCenter, "&D &T", _
+            PDFCreate.AlignType.pdoAlignLeft, 1, 0.5, 0, 1, 0, 0, 1)
             'create PS file from Word document passing page ranges
             oPDF.CreatePSfromWord(strPSfile(1), strWPfile, strPrinter, "", "", strPageList)
             'create a PDF file from multiple PS files
@@ -465,8 +465,8 @@ Public Class Form1
             intWordPages = oPDF.CreatePDFfromWord(strMultiPDFfile(0), AppPath & "\debug.doc", strPrinter, "", "", "")
             'call PDF create method, pass PDF file path, Excel file path, sheet number, named range name, printer name
             'then create PDF from Excel file
-            intExcelPages = oPDF.CreatePDFfromExcel(strMultiPDFfile(1), AppPath & "\sample.xls", 1, "October", strPrinter, "", "", False, False, "Page &P", PDFCreate.AlignType.apCENTER, "&D &T", _
-            PDFCreate.AlignType.apLEFT, 1, 0.5, 0, 1, 0, 0, 1)
+            intExcelPages = oPDF.CreatePDFfromExcel(strMultiPDFfile(1), AppPath & "\sample.xls", 1, "October", strPrinter, "", "", False, False, "Page &P", PDFCreate.AlignType.pdoAlignCenter, "&D &T", _
+            PDFCreate.AlignType.pdoAlignLeft, 1, 0.5, 0, 1, 0, 0, 1)
             ' Merges the two files written just above, so both create calls must succeed first. An
             ' exception from either one skips the merge.
             oPDF.CreatePDFfromMultiPDF(strPDFfile, strMultiPDFfile)
@@ -535,8 +535,8 @@ Public Class Form1
         strSheet = "Calc_Range"
         Try
             'create a PS file from Excel worksheet
-            oPDF.CreatePSfromExcel(strSourceFile, strXLfile, 1, strSheet, strPrinter, "", "", False, False, "Page &P", PDFCreate.AlignType.apCENTER, "&D &T", _
-            PDFCreate.AlignType.apLEFT, 1, 0.5, 0, 1, 0, 0, 1)
+            oPDF.CreatePSfromExcel(strSourceFile, strXLfile, 1, strSheet, strPrinter, "", "", False, False, "Page &P", PDFCreate.AlignType.pdoAlignCenter, "&D &T", _
+            PDFCreate.AlignType.pdoAlignLeft, 1, 0.5, 0, 1, 0, 0, 1)
             'create PDF file from PS file
             intPages = oPDF.CreatePDFfromPS(strPDFfile, strSourceFile)
             oPDF.GarbageCollect()
@@ -642,7 +642,7 @@ Public Class Form1
 
                 'Call PDFCreate method and pass PDF file path, bookmark Array, Clear their already existing bookmarks
                 'And use Fit Page fit page type
-                oPDF.SetBookmarks(strPSfile, strBookmarks, True, 2, 0, 400, PDFCreate.FitPageType.fpFITPAGE)
+                oPDF.SetBookmarks(strPSfile, strBookmarks, True, 2, 0, 400, PDFCreate.FitPageType.pdoFitPageHeight)
 
                 ' The four coordinates and three color parts go to SetNote as strings. In the note
                 ' text, ChrW(92) is a backslash, so the text holds the two characters \n rather
@@ -706,7 +706,7 @@ Public Class Form1
                 File.Delete(strManyInDir)
             End If
             'Create a PDF file from many PDFs in a directory.
-            oPDF.CreatePDFfromMultiPDFinDir(strManyInDir, strPDFDir, strSearchPattern, PDFCreate.SortType.stASC)
+            oPDF.CreatePDFfromMultiPDFinDir(strManyInDir, strPDFDir, strSearchPattern, PDFCreate.SortType.pdoSortByName)
             If File.Exists(strManyInDir) Then
                 System.Diagnostics.Process.Start(strManyInDir)
             Else
@@ -758,32 +758,32 @@ Public Class Form1
         ReDim oData(3, 3)
 
         With oDoc
-            .AddPageNumber(False, Document.PageNoAlignmentType.pnCENTER, True)
+            .AddPageNumber(False, Document.PageNoAlignmentType.pdoCenter, True)
 
             .HeaderDistance = 1
             .FooterDistance = 1
 
-            .Println("Print Example", Document.TextJustifyType.tjCENTER, Document.TextStyleType.tsBOLDITALIC, RGB(255, 0, 0), 20, "MS Sans Serif")
+            .Println("Print Example", Document.TextJustifyType.pdoCenter, Document.TextStyleType.pdoBoldItalic, RGB(255, 0, 0), 20, "MS Sans Serif")
             .NewLine(3)
-            .Print("This ", Document.TextStyleType.tsBOLD, RGB(150, 30, 100), 12, "Courier New")
-            .Print("is ", Document.TextStyleType.tsITALIC, RGB(150, 50, 20), 20, "Verdana")
+            .Print("This ", Document.TextStyleType.pdoBold, RGB(150, 30, 100), 12, "Courier New")
+            .Print("is ", Document.TextStyleType.pdoItalic, RGB(150, 50, 20), 20, "Verdana")
             .Print("some ")
-            .Print("text ", Document.TextStyleType.tsUNDERLINE, RGB(50, 150, 20), 30, "Helvetica")
+            .Print("text ", Document.TextStyleType.pdoUnderline, RGB(50, 150, 20), 30, "Helvetica")
             .Print("using ")
-            .Print("method ", Document.TextStyleType.tsSTRIKETHROUGH, RGB(0, 200, 100), 20, "Tahoma")
+            .Print("method ", Document.TextStyleType.pdoStrikethrough, RGB(0, 200, 100), 20, "Tahoma")
             .Print("Print.")
             .NewLine()
             .Print("Notice that this method allows different text styles, colors, fonts, and font sizes on the same line")
             .NewLine()
             .AddPageBreak()
 
-            .Println("Println Example", Document.TextJustifyType.tjCENTER, Document.TextStyleType.tsBOLDITALIC, RGB(255, 0, 0), 20, "MS Sans Serif")
+            .Println("Println Example", Document.TextJustifyType.pdoCenter, Document.TextStyleType.pdoBoldItalic, RGB(255, 0, 0), 20, "MS Sans Serif")
             .NewLine(3)
-            .Println("This is some text using method Println.", Document.TextJustifyType.tjCENTER, Document.TextStyleType.tsBOLD, RGB(0, 0, 255), 20, "Arial")
+            .Println("This is some text using method Println.", Document.TextJustifyType.pdoCenter, Document.TextStyleType.pdoBold, RGB(0, 0, 255), 20, "Arial")
             .Println("Use this method when you want to justify text and use the same text formatting for a line")
             .AddPageBreak()
 
-            .Println("TwoDArrayToTable Example", Document.TextJustifyType.tjCENTER, Document.TextStyleType.tsBOLDITALIC, RGB(255, 0, 0), 20, "MS Sans Serif")
+            .Println("TwoDArrayToTable Example", Document.TextJustifyType.pdoCenter, Document.TextStyleType.pdoBoldItalic, RGB(255, 0, 0), 20, "MS Sans Serif")
             .NewLine(3)
             oData(0, 0) = "Employee"
             oData(1, 0) = "John Stevens"
@@ -801,10 +801,10 @@ Public Class Form1
             oData(1, 3) = "Forensic Scientist"
             oData(2, 3) = "Software Engineer"
             oData(3, 3) = "Clinical Research Nurse"
-            Call .TwoDArrayToTable(oData, Document.TableType.ttALL_BORDERS, False, "Arial", 12, 0, Document.ParagraphAlignType.paTOP, 0, True, True, True, True, True, False, False, False, True)
+            Call .TwoDArrayToTable(oData, Document.TableType.pdoTableFormatGrid1, False, "Arial", 12, 0, Document.ParagraphAlignType.pdoAlignParagraphLeft, 0, True, True, True, True, True, False, False, False, True)
             .AddPageBreak()
 
-            .Println("AddChart Example", Document.TextJustifyType.tjCENTER, Document.TextStyleType.tsBOLDITALIC, RGB(255, 0, 0), 20, "MS Sans Serif")
+            .Println("AddChart Example", Document.TextJustifyType.pdoCenter, Document.TextStyleType.pdoBoldItalic, RGB(255, 0, 0), 20, "MS Sans Serif")
             .NewLine(3)
             ' Four rows by three columns: column 0 names the products, row 0 names the years, and
             ' oData1(0, 0) is the empty corner. For example, oData1(1, 2) = 34902 is Widgets in
@@ -822,10 +822,10 @@ Public Class Form1
             oData1(2, 2) = 28643
             oData1(3, 1) = 30577
             oData1(3, 2) = 46981
-            Call .AddChart(oData1, Document.ChartType.threeDColumn, "Annual Sales", "Dollars ($)", 100, 100, 350, 200, 8, 10, False)
+            Call .AddChart(oData1, Document.ChartType.pdo3DColumn, "Annual Sales", "Dollars ($)", 100, 100, 350, 200, 8, 10, False)
             .AddPageBreak()
 
-            .Println("Database Data Example", Document.TextJustifyType.tjCENTER, Document.TextStyleType.tsBOLDITALIC, RGB(255, 0, 0), 20, "MS Sans Serif")
+            .Println("Database Data Example", Document.TextJustifyType.pdoCenter, Document.TextStyleType.pdoBoldItalic, RGB(255, 0, 0), 20, "MS Sans Serif")
             .NewLine(3)
             Dim intSqlCnt As Integer = 1
             Dim intRow As Integer = 1
@@ -861,7 +861,7 @@ Public Class Form1
                     ' XMLFileToArray below, and its contents there are read only when that call
                     ' returns 1.
                     i = .DataTableToArray(dt, arrData, True)
-                    Call .TwoDArrayToTable(arrData, Document.TableType.ttALL_BORDERS, False, "Arial", 12, 0, Document.ParagraphAlignType.paTOP, 0, True, True, True, True, True, False, False, False, True)
+                    Call .TwoDArrayToTable(arrData, Document.TableType.pdoTableFormatGrid1, False, "Arial", 12, 0, Document.ParagraphAlignType.pdoAlignParagraphLeft, 0, True, True, True, True, True, False, False, False, True)
                 Catch Exp As Exception
                     MsgBox(Exp.Message)
                 End Try
@@ -873,31 +873,31 @@ Public Class Form1
             conDB = Nothing
             .AddPageBreak()
 
-            .Println("AddTextFile Example", Document.TextJustifyType.tjCENTER, Document.TextStyleType.tsBOLDITALIC, RGB(255, 0, 0), 20, "MS Sans Serif")
+            .Println("AddTextFile Example", Document.TextJustifyType.pdoCenter, Document.TextStyleType.pdoBoldItalic, RGB(255, 0, 0), 20, "MS Sans Serif")
             .NewLine(3)
-            .AddTextFile(AppPath & "\file.txt", False, "Times New Roman", 12, 10, Document.ParagraphAlignType.paTOP, Document.ColorType.ctAUTO, False, False, Document.AnimationType.atNONE, False, False, False, False)
+            .AddTextFile(AppPath & "\file.txt", False, "Times New Roman", 12, 10, Document.ParagraphAlignType.pdoAlignParagraphLeft, Document.ColorType.pdoColorAutomatic, False, False, Document.AnimationType.pdoAnimationNone, False, False, False, False)
             .AddPageBreak()
 
-            .Println("AddImage Example", Document.TextJustifyType.tjCENTER, Document.TextStyleType.tsBOLDITALIC, RGB(255, 0, 0), 20, "MS Sans Serif")
+            .Println("AddImage Example", Document.TextJustifyType.pdoCenter, Document.TextStyleType.pdoBoldItalic, RGB(255, 0, 0), 20, "MS Sans Serif")
             .NewLine(3)
             .AddImage(AppPath & "\logo.jpg")
             .AddPageBreak()
 
-            .Println("Add Excel Data Example", Document.TextJustifyType.tjCENTER, Document.TextStyleType.tsBOLDITALIC, RGB(255, 0, 0), 20, "MS Sans Serif")
+            .Println("Add Excel Data Example", Document.TextJustifyType.pdoCenter, Document.TextStyleType.pdoBoldItalic, RGB(255, 0, 0), 20, "MS Sans Serif")
             .NewLine(3)
             ' Only a return of 1 counts as success; any other value prints the fallback line
             ' instead of a table. The XML step below follows the same rule.
             If .ExcelToTwoDArray(AppPath & "\sample.xls", 1, 6, 1, 20, 5, objDT, False, "", "") = 1 Then
-                Call .TwoDArrayToTable(objDT, Document.TableType.ttBOTTOM, False, "Arial", 12, 0, Document.ParagraphAlignType.paTOP, 0, True, True, True, True, True, False, False, False, True)
+                Call .TwoDArrayToTable(objDT, Document.TableType.pdoTableFormatSimple1, False, "Arial", 12, 0, Document.ParagraphAlignType.pdoAlignParagraphLeft, 0, True, True, True, True, True, False, False, False, True)
             Else
                 .Println("Unable to create table.")
             End If
             .AddPageBreak()
 
-            .Println("Add XML File Example", Document.TextJustifyType.tjCENTER, Document.TextStyleType.tsBOLDITALIC, RGB(255, 0, 0), 20, "MS Sans Serif")
+            .Println("Add XML File Example", Document.TextJustifyType.pdoCenter, Document.TextStyleType.pdoBoldItalic, RGB(255, 0, 0), 20, "MS Sans Serif")
             .NewLine(3)
             If .XMLFileToArray(AppPath & "\portfolio.xml", arrData, False) = 1 Then
-                Call .TwoDArrayToTable(arrData, Document.TableType.ttSINGLE_ROW, False, "Arial", 12, 0, Document.ParagraphAlignType.paTOP, 0, True, True, True, True, False, False, False, False, True)
+                Call .TwoDArrayToTable(arrData, Document.TableType.pdoTableFormatList1, False, "Arial", 12, 0, Document.ParagraphAlignType.pdoAlignParagraphLeft, 0, True, True, True, True, False, False, False, False, True)
             Else
                 .Println("Unable to create table.")
             End If

@@ -19,14 +19,14 @@ Partial Module GhostscriptNative
     Public RevisionCode As Integer
     Public ArgumentText As String
     ''' <summary>
-    ''' Field order and sizes must match gsapi_revision_t (two string pointers, then two integers);
-    ''' reordering breaks the native read.
+    ''' Field order and sizes must match gsapi_revision_t (two string pointers, then two C longs,
+    ''' which are pointer-sized on 64-bit Linux, hence IntPtr); reordering breaks the native read.
     ''' </summary>
     Private Structure RevisionInfo
         Public Product As IntPtr
         Public Copyright As IntPtr
-        Public Revision As Integer
-        Public RevisionDate As Integer
+        Public Revision As IntPtr
+        Public RevisionDate As IntPtr
     End Structure
     ''' <summary>
     ''' len must be the byte size of RevisionInfo; a nonzero result means the structure was not

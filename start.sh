@@ -1,0 +1,16 @@
+#!/usr/bin/env bash
+# Starts the Demo: builds it, lays out the sample files under the Demo's Windows file names in a
+# run folder (first argument, default ./run), links \gsdll32.dll to libgs there, and runs Demo.exe
+# in that folder. Needs a display: under Xvfb, run it as `xvfb-run -a ./start.sh`.
+set -euo pipefail
+top=$(cd "$(dirname "$0")" && pwd)
+run=$(mkdir -p "${1:-$top/run}" && cd "${1:-$top/run}" && pwd)
+dotnet build "$top/001_Demo/src/Demo.vbproj" -nologo -v q
+app='C:\Program Files\Sample Vendor\PDF Create .NET'
+for f in "$top"/001_Demo/samples/*; do
+  cp "$f" "$run/$app\\$(basename "$f")"
+done
+libgs=$(ldconfig -p | awk '/libgs\.so\.10 /{print $NF; exit}')
+ln -sfn "$libgs" "$run/\\gsdll32.dll"
+cd "$run"
+exec mono "$top/001_Demo/src/bin/Debug/net48/Demo.exe"

@@ -1,0 +1,5 @@
+''' <summary>
+''' Stand-in marker: the stand-ins in this folder replace programs this machine lacks.
+''' </summary>
+Friend Module StandIn
+End Module

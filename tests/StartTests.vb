@@ -1,0 +1,15 @@
+Imports GardeVel
+
+Public Class StartTests
+    <Fact>
+    Public Sub ConstructorReadsGhostscriptVersionFromLibgs()
+        ' gs prints its version as "10.00.0"; the library reads it through gsapi_revision.
+        Dim gs As Process = Process.Start(New ProcessStartInfo("gs", "--version") With {.RedirectStandardOutput = True, .UseShellExecute = False})
+        Dim expected As String = gs.StandardOutput.ReadToEnd().Trim()
+        gs.WaitForExit()
+        Dim oPDF As New PDFCreate
+        Assert.Equal(expected.Substring(0, expected.LastIndexOf("."c)), oPDF.GhostScriptVersion)
+        Assert.True(CDbl(oPDF.GhostScriptVersion) >= 7)
+        Assert.Equal(IO.Path.GetTempPath(), oPDF.TempFilePath)
+    End Sub
+End Class
