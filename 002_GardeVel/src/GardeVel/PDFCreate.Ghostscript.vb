@@ -21,8 +21,12 @@ Partial Public NotInheritable Class PDFCreate
 		Throw New NotImplementedException()
 	End Function
 
+	''' <summary>
+	''' The PDF's page count, read by Ghostscript's PDF interpreter.
+	''' </summary>
 	Public Function GetTotalPages(ByVal strPDFFile As String) As Integer
-		Throw New NotImplementedException()
+		If Not File.Exists(strPDFFile) Then Throw New FileNotFoundException("PDF file not found.", strPDFFile)
+		Return CInt(AppState.GhostscriptNative.RunGhostscript("-q", "-dNODISPLAY", "-dNOSAFER", "-dBATCH", "-sPDFInput=" & strPDFFile, "-c", "PDFInput (r) file runpdfbegin pdfpagecount = quit").Trim())
 	End Function
 
 	Public Sub Print(ByVal strFile As String, ByVal strGhostScriptPath As String, ByVal strPrinter As String, ByVal intNumCopies As Integer, ByVal intFirstPage As Integer, ByVal intLastPage As Integer, ByVal strPassword As String, ByVal blnFlag1 As Boolean, ByVal blnFlag2 As Boolean)
