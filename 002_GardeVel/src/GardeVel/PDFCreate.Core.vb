@@ -29,18 +29,20 @@ Partial Public NotInheritable Class PDFCreate
 				switches.Add("-dEncryptionR=3")
 				switches.Add("-dKeyLength=128")
 			End If
-			If PDFPermissions <> 0 Then switches.Add("-dPermissions=" & PDFPermissions)
+			' With 40-bit keys Ghostscript wants every bit above the four permission flags set.
+			If PDFPermissions <> 0 Then switches.Add("-dPermissions=" & IIf(PDFVersion = PDFVersionType.pdoAcrobat3 OrElse PDFVersion = PDFVersionType.pdoAcrobat4, PDFPermissions Or &HFFFFFFC0, PDFPermissions))
 		End If
 		Return switches.ToArray()
 	End Function
 
 	''' <summary>
 	''' Converts the PS or PDF files, in order, into one PDF with the PDF settings, and returns its
-	''' page count.
+	''' page count. PDF inputs are opened with PDFPassword.
 	''' </summary>
 	Private Function ConvertToPDF(ByVal strPDFFile As String, ByVal strInputFiles() As String) As Integer
 		Dim args As New System.Collections.Generic.List(Of String)(New String() {"-q", "-dNOPAUSE", "-dBATCH", "-dSAFER", "-sDEVICE=pdfwrite", "-sOutputFile=" & strPDFFile})
 		args.AddRange(PDFSettingSwitches())
+		args.Add("-sPDFPassword=" & PDFPassword)
 		args.Add("-f")
 		args.AddRange(strInputFiles)
 		AppState.GhostscriptNative.RunGhostscript(args.ToArray())
