@@ -1,7 +1,3 @@
-' Mono's PrinterSettings fails when two threads load the printers at once (as PDFCreate's
-' constructor does): test classes run one at a time.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 Public Class MarksTests
     Implements IDisposable
     Private ReadOnly oPDF As New GardeVel.PDFCreate
