@@ -1,7 +1,6 @@
 ' Word, text file, Excel, PowerPoint, Publisher and Visio jobs through the host stand-ins, called
 ' as the Demo calls them, on the Demo's samples; and the rules: page lists, range choice, header
 ' and footer codes, fitting, multi-sheet arrays, hidden slides.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class OfficeTests
     Private Const Printer As String = "Generic PostScript Printer"
