@@ -58,13 +58,14 @@ Public Class StandInPrinter
                     ' unit says, so the page is laid out in points.
                     e.Graphics.PageUnit = GraphicsUnit.Point
                     Dim area As New RectangleF(e.MarginBounds.X * 0.72F, e.MarginBounds.Y * 0.72F, e.MarginBounds.Width * 0.72F, e.MarginBounds.Height * 0.72F)
-                    Using brush As New SolidBrush(TextColor), small As New Font(Font.FontFamily, 8)
+                    ' Fonts sized in page units (points): Mono draws a font sized in points 4/3 too big.
+                    Using brush As New SolidBrush(TextColor), small As New Font(Font.FontFamily, 8, GraphicsUnit.World), pageFont As New Font(Font.FontFamily, Font.SizeInPoints, Font.Style, GraphicsUnit.World)
                         DrawLine(e.Graphics, page.Header, small, brush, HeaderAlignment, area.Left, area.Top / 2, area.Width)
                         DrawLine(e.Graphics, page.Footer, small, brush, FooterAlignment, area.Left, area.Bottom + (e.PageBounds.Height * 0.72F - area.Bottom) / 2 - small.GetHeight(e.Graphics), area.Width)
                         Dim y As Single = area.Top
                         Dim lineHeight As Single = Font.GetHeight(e.Graphics)
                         Do While lineIndex < lines(pageIndex).Length AndAlso (y + lineHeight <= area.Bottom OrElse y = area.Top)
-                            DrawLine(e.Graphics, lines(pageIndex)(lineIndex), Font, brush, Alignment, area.Left, y, area.Width)
+                            DrawLine(e.Graphics, lines(pageIndex)(lineIndex), pageFont, brush, Alignment, area.Left, y, area.Width)
                             y += lineHeight
                             lineIndex += 1
                         Loop

@@ -6,6 +6,8 @@ Partial Public NotInheritable Class PDFCreate
 	' The caption of the "Print to File" window that the sender answers when the caller gives none.
 	Private Const DefaultSaveWindowCaption As String = "Print to File"
 	Private Const SenderFileName As String = "PDFOSEND.EXE"
+	' Where the sender is looked for first: beside the program (a test points it elsewhere).
+	Friend strSenderFolder As String = AppDomain.CurrentDomain.BaseDirectory
 
 	''' <summary>
 	''' The Ghostscript switches for the PDF settings: version, passwords and permissions. A user
@@ -83,9 +85,10 @@ Partial Public NotInheritable Class PDFCreate
 	''' not stop the job), the sender is started with the save-window caption and the PS file, the
 	''' host prints, and the file is awaited for up to DefaultTimeout seconds.
 	''' </summary>
-	Private Sub PrintThroughSender(ByVal strPSFile As String, ByVal strPrinter As String, ByVal strSaveWindowCaption As String, ByVal print As Action)
-		Dim strSender As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, SenderFileName)
-		If Not File.Exists(strSender) Then strSender = Path.Combine(Environment.SystemDirectory, SenderFileName)
+	Friend Sub PrintThroughSender(ByVal strPSFile As String, ByVal strPrinter As String, ByVal strSaveWindowCaption As String, ByVal print As Action)
+		Dim strSender As String = Path.Combine(strSenderFolder, SenderFileName)
+		' Mono has no system folder (SystemDirectory is ""), which would look in the current folder.
+		If Not File.Exists(strSender) AndAlso Environment.SystemDirectory <> "" Then strSender = Path.Combine(Environment.SystemDirectory, SenderFileName)
 		If Not File.Exists(strSender) Then Throw New Exception(MissingSenderMessage)
 		If strSaveWindowCaption = "" Then strSaveWindowCaption = DefaultSaveWindowCaption
 		SetDefPrinter(strPrinter)
