@@ -1,10 +1,5 @@
 Imports GardeVel
 
-' The PDF settings are module-wide (shared by every PDFCreate instance), and Mono's printer list
-' (read by PDFCreate's constructor) breaks when two threads load it at once: test classes run one
-' at a time. Each test that sets the PDF settings resets them at its end.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 Public Class GhostscriptTests
     Private ReadOnly Dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "gs" & Guid.NewGuid().ToString("N"))).FullName
 

@@ -1,9 +1,5 @@
 Imports GardeVel
 
-' Mono's printer list is loaded without a lock (PrinterSettings fails when two threads load it)
-' and the stand-in's dialog is one for all, so tests that print run one at a time.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ' Issue 5: the image and text jobs (.NET printing) and the core's sender route.
 Public Class PrintingTests
     Private Const Printer As String = "Generic PostScript Printer"
