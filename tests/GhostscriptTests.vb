@@ -1,5 +1,3 @@
-Imports GardeVel
-
 Public Class GhostscriptTests
     Private ReadOnly Dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "gs" & Guid.NewGuid().ToString("N"))).FullName
 

@@ -1,8 +1,3 @@
-Imports GardeVel
-
-' Serial: Mono's first PrinterSettings (PDFCreate.New) fills a printer cache unsafely when two test
-' classes start at once, and there is one "Print to File" dialog for the sender to answer.
-
 ' Access, Crystal Reports, AutoCAD, Internet Explorer and the Snapshot viewer, through their stand-ins.
 Public Class HostsTests
     Private Const Printer As String = "Generic PostScript Printer"

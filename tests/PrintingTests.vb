@@ -1,5 +1,3 @@
-Imports GardeVel
-
 ' Issue 5: the image and text jobs (.NET printing) and the core's sender route.
 Public Class PrintingTests
     Private Const Printer As String = "Generic PostScript Printer"

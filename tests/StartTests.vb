@@ -1,5 +1,3 @@
-Imports GardeVel
-
 Public Class StartTests
     <Fact>
     Public Sub ConstructorReadsGhostscriptVersionFromLibgs()
