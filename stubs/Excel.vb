@@ -146,10 +146,6 @@ Public Class ExcelRange
     Public Shared Function Codes(ByVal strText As String, ByVal intPage As Integer, ByVal intPages As Integer) As String
         Return strText.Replace("&P", CStr(intPage)).Replace("&N", CStr(intPages)).Replace("&D", Now.ToShortDateString()).Replace("&T", Now.ToShortTimeString())
     End Function
-
-    Private Shared Function Hundredths(ByVal sngPoints As Single) As Integer
-        Return CInt(sngPoints * 100 / 72)
-    End Function
 End Class
 
 ' In points; Excel's own margins: 0.75 inch at top and bottom, 0.7 inch at the sides.

@@ -25,6 +25,11 @@ Public Module OfficePages
         Return pages
     End Function
 
+    ' Points in hundredths of an inch, the unit of the printer's margins.
+    Public Function Hundredths(ByVal sngPoints As Single) As Integer
+        Return CInt(sngPoints * 100 / 72)
+    End Function
+
     ' The printable area of the printer's pages, in points (as StandInPrinter lays them out).
     Public Function Area(ByVal printer As StandInPrinter) As SizeF
         Dim paper As PaperSize = New PrinterSettings().DefaultPageSettings.PaperSize

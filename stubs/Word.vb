@@ -68,10 +68,6 @@ Public Class WordDocument
         Next
         Return result
     End Function
-
-    Private Shared Function Hundredths(ByVal sngPoints As Single) As Integer
-        Return CInt(sngPoints * 100 / 72)
-    End Function
 End Class
 
 ' In points; Word's own margins: 1 inch at top and bottom, 1.25 inches at the sides.
