@@ -10,7 +10,7 @@ app='C:\Program Files\Sample Vendor\PDF Create .NET'
 for f in "$top"/001_Demo/samples/*; do
   cp "$f" "$run/$app\\$(basename "$f")"
 done
-libgs=$(ldconfig -p | awk '/libgs\.so\.10 /{print $NF; exit}')
+libgs=$(ldconfig -p | awk '/libgs\.so\.10 /{p = $NF} END {print p}')
 ln -sfn "$libgs" "$run/\\gsdll32.dll"
 cd "$run"
 exec mono "$top/001_Demo/src/bin/Debug/net48/Demo.exe"
