@@ -13,14 +13,6 @@ Public Class GhostscriptTests
         Return IO.Path.Combine(Dir, name)
     End Function
 
-    ' Runs a poppler tool; returns its output and error text.
-    Private Shared Function Run(ByVal exe As String, ByVal args As String) As String
-        Dim p As Process = Process.Start(New ProcessStartInfo(exe, args) With {.RedirectStandardOutput = True, .RedirectStandardError = True, .UseShellExecute = False})
-        Dim text As String = p.StandardOutput.ReadToEnd() & p.StandardError.ReadToEnd()
-        p.WaitForExit()
-        Return text
-    End Function
-
     <Fact>
     Public Sub CreatePDFfromPSReturnsPageCount()
         Dim oPDF As New PDFCreate

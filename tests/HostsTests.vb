@@ -12,12 +12,6 @@ Public Class HostsTests
         Return IO.Path.Combine(Dir, strName & ".pdf")
     End Function
 
-    Private Shared Function Run(ByVal strProgram As String, ByVal strArgs As String) As String
-        Dim p As Process = Process.Start(New ProcessStartInfo(strProgram, strArgs) With {.RedirectStandardOutput = True, .UseShellExecute = False})
-        Run = p.StandardOutput.ReadToEnd()
-        p.WaitForExit()
-    End Function
-
     Private Shared Function PdfText(ByVal strPDF As String) As String
         Return Run("pdftotext", """" & strPDF & """ -")
     End Function

@@ -29,7 +29,7 @@ Public Class MarksTests
         Assert.Contains("/OpenAction [" & PageRef(raw, 2) & " 0 R /FitV 0]", raw)
         Assert.Contains("/Annots", PageObject(raw, 1))
         Assert.Matches("/Rect \[400 550 500 650\]\s*/Open false\s*/C \[1 1 0.5\]\s*/T\(John Doe\)\s*/Contents\(This is a \\rtest note\.\)", raw)
-        Dim info As String = Tool("pdfinfo", pdf)
+        Dim info As String = Run("pdfinfo", pdf)
         Assert.Matches("Title: +My PDF File\nSubject: +Subject goes here\nKeywords: +keyword1 keyword2 keyword3\nAuthor: +Sample Vendor\n", info)
         Assert.Matches("Pages: +5\n[\s\S]*Page rot: +0\n", info)
         AppState.GhostscriptNative.RunGhostscript("-q", "-dNOPAUSE", "-dBATCH", "-sDEVICE=txtwrite", "-sOutputFile=" & IO.Path.Combine(Folder, "p%d.txt"), pdf)
@@ -116,14 +116,7 @@ Public Class MarksTests
 
     ' The outline as pdftohtml lists it, one line.
     Private Shared Function Outline(ByVal pdf As String) As String
-        Dim xml As String = Tool("pdftohtml", "-xml -i -stdout " & pdf).Replace(vbLf, "")
+        Dim xml As String = Run("pdftohtml", "-xml -i -stdout " & pdf).Replace(vbLf, "")
         Return xml.Substring(xml.IndexOf("<outline>"), xml.LastIndexOf("</outline>") + 10 - xml.IndexOf("<outline>"))
-    End Function
-
-    Private Shared Function Tool(ByVal name As String, ByVal args As String) As String
-        Using p As Process = Process.Start(New ProcessStartInfo(name, args) With {.RedirectStandardOutput = True, .UseShellExecute = False})
-            Tool = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-        End Using
     End Function
 End Class
