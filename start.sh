@@ -6,7 +6,7 @@ set -euo pipefail
 top=$(cd "$(dirname "$0")" && pwd)
 run=$(mkdir -p "${1:-$top/run}" && cd "${1:-$top/run}" && pwd)
 dotnet build "$top/001_Demo/src/Demo.vbproj" -nologo -v q
-app='C:\Program Files\Sample Vendor\PDF Create .NET'
+app=$(sed -n 's/^[[:space:]]*AppPath = "\(.*\)"[[:space:]]*$/\1/p' "$top/001_Demo/src/Form1.vb")
 for f in "$top"/001_Demo/samples/*; do
   cp "$f" "$run/$app\\$(basename "$f")"
 done
