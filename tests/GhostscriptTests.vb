@@ -48,6 +48,16 @@ Public Class GhostscriptTests
     End Sub
 
     <Fact>
+    Public Sub SortByNameOrdersMultiPDFinDirRowsByFileName()
+        ' CreatePDFfromMultiPDFinDir's table (name, size, time) and sort; the method itself stops
+        ' at a hidden string before it lists the folder.
+        Dim rows(,) As Object = {{"c.pdf", 1L, Now}, {"a.pdf", 3L, Now}, {"b.pdf", 2L, Now}}
+        Dim names() As String = {"c.pdf", "a.pdf", "b.pdf"}
+        Array.Sort(New Integer() {0, 1, 2}, names, New ArrayComparison.LateBoundArrayComparer(rows))
+        Assert.Equal(New String() {"a.pdf", "b.pdf", "c.pdf"}, names)
+    End Sub
+
+    <Fact>
     Public Sub GetTotalPagesCountsEncryptedPDFOnlyWithItsPassword()
         Dim oPDF As New PDFCreate
         Assert.Equal(1, oPDF.GetTotalPages(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../001_Demo/samples/pdfcnet.pdf")))

@@ -15,8 +15,8 @@ Implements System.Collections.IComparer
  Public Function Compare(ByVal x As Object, ByVal y As Object) _
  As Integer Implements System.Collections.IComparer.Compare
 
-  ' x and y are row indices; rows are ordered by their column-1 entries.
-  Return CType(Me.sortArray(CInt(x), 1).CompareTo(Me.sortArray(CInt(y), 1)), Integer)
+  ' x and y are row indices; rows are ordered by their column-0 entries (the file names).
+  Return CType(Me.sortArray(CInt(x), 0).CompareTo(Me.sortArray(CInt(y), 0)), Integer)
 
  End Function
 

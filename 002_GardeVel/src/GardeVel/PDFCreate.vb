@@ -169,6 +169,7 @@ Partial Public NotInheritable Class PDFCreate
 			Dim Graph As System.Drawing.Image
 			Graph = System.Drawing.Image.FromFile(strImageFile)
 			TotalImagePages = Graph.GetFrameCount(System.Drawing.Imaging.FrameDimension.Page)
+			Graph.Dispose()
 		End Get
 	End Property
 	
@@ -491,8 +492,8 @@ Partial Public NotInheritable Class PDFCreate
 			
 			For i = 0 To UBound(Files, 1)
 				sortarr(i) = i
-				' strNames holds full paths in Dir order, and this array is what the merge
-				' receives.
+				' strNames holds full paths in Dir order until a sort by name below reorders it
+				' with sortarr, and this array is what the merge receives.
 				strNames(i) = Path & Files(i, 0)
 			Next i
 			' Any value outside the two SortType members is treated as no sorting.
@@ -502,9 +503,9 @@ Partial Public NotInheritable Class PDFCreate
 			
 			If lngSortType = SortType.pdoSortByName Then
 				' The comparer reads the Files table, so sortarr is ordered as a list of row
-				' indexes, not as the rows themselves.
+				' indexes, not as the rows themselves; strNames is reordered along with it.
 				objsort = New ArrayComparison.LateBoundArrayComparer(Files)
-				Array.Sort(sortarr, objsort)
+				Array.Sort(sortarr, strNames, objsort)
 			End If
 			
 			' An existing file at the output path is deleted before the merge starts.
