@@ -60,9 +60,9 @@ Public Class Form1
             & "This file can be found in folder C:\Program Files\gs\gs8.54\bin", MsgBoxStyle.Critical)
         End If
 
-        ' CDbl turns the version string into a number, so "6.5" gets the notice and "7.0" does
+        ' CDbl turns the version string into a number, so "7.5" gets the notice and "8.0" does
         ' not. A string CDbl cannot read throws here, and nothing in Load catches it.
-        If CDbl(oPDF.GhostScriptVersion) < 7 Then
+        If CDbl(oPDF.GhostScriptVersion) < 8 Then
             MsgBox("You must install GhostScript 8 or greater and a PostScript Printer." & vbCrLf _
             & "See file C:\Program Files\Sample Vendor\PDF Create .NET\pdfcnet.pdf", MsgBoxStyle.Information)
         End If
@@ -835,7 +835,13 @@ Public Class Form1
             Dim strSql As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & AppPath & "\Author.mdb" & _
                 ";Persist Security Info=False"
             Dim conDB As New OleDb.OleDbConnection(strSql)
-            conDB.Open()
+            ' A connection that fails to open is reported and left closed, so the check below
+            ' skips the table and the document is still saved and closed.
+            Try
+                conDB.Open()
+            Catch Exp As Exception
+                MsgBox(Exp.Message)
+            End Try
 
             ' The aliases become the DataTable column names. The brackets are needed because the
             ' names hold spaces.
