@@ -87,7 +87,7 @@ Partial Module GhostscriptNative
     ''' (page1.png, page2.png, … for page.png), counted from 1. The PDF is read with the user
     ''' password in InputText.
     ''' </summary>
-    Public Sub EfclROQHP(ByVal strPDFFile As String, ByVal strPNGFile As String, ByVal intFirstPage As Integer, ByVal intLastPage As Integer, ByVal intResolution As Integer)
+    Public Sub RenderPNGPages(ByVal strPDFFile As String, ByVal strPNGFile As String, ByVal intFirstPage As Integer, ByVal intLastPage As Integer, ByVal intResolution As Integer)
         If intLastPage > intFirstPage Then strPNGFile = System.IO.Path.ChangeExtension(strPNGFile, Nothing) & "%d" & System.IO.Path.GetExtension(strPNGFile)
         RunGhostscript("-q", "-dNOPAUSE", "-dBATCH", "-dSAFER", "-sDEVICE=png16m", "-r" & intResolution, "-dFirstPage=" & intFirstPage, "-dLastPage=" & intLastPage, "-sPDFPassword=" & InputText, "-sOutputFile=" & strPNGFile, "-f", strPDFFile)
     End Sub

@@ -74,12 +74,12 @@ Partial Public NotInheritable Class PDFCreate
 	''' The special folder's path, with a trailing backslash, from SHGetSpecialFolderPath (shell32,
 	''' so Windows only). A failed call throws, so that the caller never works on a blank folder.
 	''' </summary>
-	Private Function yxxNLN8Av(ByVal lngFolder As PathKind) As String
+	Private Function GetSpecialFolderPath(ByVal lngFolder As PathKind) As String
 		Dim strPath As New String(Chr(0), 260)
 		If Not SHGetSpecialFolderPath(0, strPath, lngFolder, False) Then Throw New Exception("Special folder " & lngFolder & " not found.")
 		strPath = Left(strPath, InStr(strPath, Chr(0)) - 1)
 		If Right(strPath, 1) <> "\" Then strPath = strPath & "\"
-		yxxNLN8Av = strPath
+		GetSpecialFolderPath = strPath
 	End Function
 End Class
 End Namespace

@@ -591,7 +591,7 @@ Partial Public NotInheritable Class PDFCreate
 	End Function
 	
 	Public Sub CreatePNGfromPDF(ByVal strPDFFile As String, ByVal strPNGFile As String, ByVal intStartPage As Integer, ByVal intEndPage As Integer, ByVal intResolution As Integer)
-		AppState.GhostscriptNative.EfclROQHP(strPDFFile, strPNGFile, intStartPage, intEndPage, intResolution)
+		AppState.GhostscriptNative.RenderPNGPages(strPDFFile, strPNGFile, intStartPage, intEndPage, intResolution)
 	End Sub
 	
 	''' <summary>
@@ -702,15 +702,15 @@ Partial Public NotInheritable Class PDFCreate
 	End Property
 	
 	''' <summary>
-	''' Deletes every file in the folder returned by yxxNLN8Av whose name contains the prefix and
-	''' ends in .txt. The wildcard on each side allows any text around the prefix. If Kill fails on
-	''' a file, the exception ends the loop. The function always returns Nothing.
+	''' Deletes every file in the folder returned by GetSpecialFolderPath whose name contains the
+	''' prefix and ends in .txt. The wildcard on each side allows any text around the prefix. If Kill
+	''' fails on a file, the exception ends the loop. The function always returns Nothing.
 	''' </summary>
 	Private Function ClearTempFiles() As Object
 		Dim strMatch As String
 		Dim strFolder As String
 		Dim strPrefix As String
-		strFolder = yxxNLN8Av(PathKind.TempFolder)
+		strFolder = GetSpecialFolderPath(PathKind.TempFolder)
 		strPrefix = StringUtil.DecodeBase64Unicode("cgBlAGcAbgBvAHcAWwA=")
 		strMatch = Dir(strFolder & StringUtil.DecodeBase64Unicode("KgA=") & strPrefix & StringUtil.DecodeBase64Unicode("KgAuAHQAeAB0AA=="))
 		Do While strMatch <> ""
