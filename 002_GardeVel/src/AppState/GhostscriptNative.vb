@@ -11,13 +11,13 @@ Partial Module GhostscriptNative
     ' MODULE: GSVIEW32
     '
     ' Purpose: Interface to ghostscript DLL
-    Public OutputBuffer As String
-    Public ExitCode As Integer = 0
-    Public InputText As String = String.Empty
-    Public ErrorText As String = String.Empty
-    Public ResultCode As Integer = 0
+    Public TempFilePath As String
+    Public PDFVersion As Integer = 0
+    Public PDFPassword As String = String.Empty
+    Public PDFOwnerPassword As String = String.Empty
+    Public PDFPermissions As Integer = 0
     Public RevisionCode As Integer
-    Public ArgumentText As String
+    Public GhostScriptFilePath As String
     ''' <summary>
     ''' Field order and sizes must match gsapi_revision_t (two string pointers, then two C longs,
     ''' which are pointer-sized on 64-bit Linux, hence IntPtr); reordering breaks the native read.

@@ -85,11 +85,11 @@ Partial Module GhostscriptNative
     ''' Renders pages intFirstPage to intLastPage of a PDF to PNG at intResolution dots per inch,
     ''' one file a page: strPNGFile for one page, else strPNGFile numbered before its extension
     ''' (page1.png, page2.png, … for page.png), counted from 1. The PDF is read with the user
-    ''' password in InputText.
+    ''' password in PDFPassword.
     ''' </summary>
     Public Sub RenderPNGPages(ByVal strPDFFile As String, ByVal strPNGFile As String, ByVal intFirstPage As Integer, ByVal intLastPage As Integer, ByVal intResolution As Integer)
         If intLastPage > intFirstPage Then strPNGFile = System.IO.Path.ChangeExtension(strPNGFile, Nothing) & "%d" & System.IO.Path.GetExtension(strPNGFile)
-        RunGhostscript("-q", "-dNOPAUSE", "-dBATCH", "-dSAFER", "-sDEVICE=png16m", "-r" & intResolution, "-dFirstPage=" & intFirstPage, "-dLastPage=" & intLastPage, "-sPDFPassword=" & InputText, "-sOutputFile=" & strPNGFile, "-f", strPDFFile)
+        RunGhostscript("-q", "-dNOPAUSE", "-dBATCH", "-dSAFER", "-sDEVICE=png16m", "-r" & intResolution, "-dFirstPage=" & intFirstPage, "-dLastPage=" & intLastPage, "-sPDFPassword=" & PDFPassword, "-sOutputFile=" & strPNGFile, "-f", strPDFFile)
     End Sub
 End Module
 End Namespace

@@ -327,7 +327,7 @@ Partial Public Class Document
     Public Sub New(ByVal blnLandscape As Boolean, _
                     ByVal sngTopMargin As Single, ByVal sngLeftMargin As Single, _
                     ByVal sngRightMargin As Single, ByVal sngBottomMargin As Single)
-        mstrTempFile = AppState.GhostscriptNative.OutputBuffer & GetUniqueFileName() & StringUtil.DecodeBase64Unicode("")
+        mstrTempFile = AppState.GhostscriptNative.TempFilePath & GetUniqueFileName() & StringUtil.DecodeBase64Unicode("")
 
         Try
             If mintCount = 0 Then

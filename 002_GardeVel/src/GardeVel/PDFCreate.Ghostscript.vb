@@ -5,7 +5,7 @@ Namespace GardeVel
 Partial Public NotInheritable Class PDFCreate
 	Public Sub New()
 		strGhostScriptVersion = AppState.GhostscriptNative.GetVersionText()
-		AppState.GhostscriptNative.OutputBuffer = Path.GetTempPath()
+		AppState.GhostscriptNative.TempFilePath = Path.GetTempPath()
 		strPrinter = New System.Drawing.Printing.PrinterSettings().PrinterName
 	End Sub
 

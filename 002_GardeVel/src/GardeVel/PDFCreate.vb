@@ -129,7 +129,7 @@ Partial Public NotInheritable Class PDFCreate
 		' Without a path argument, this uses the path set through GhostScriptFilePath and the
 		' instance's current printer. It also passes one copy, zero for both numeric options, no
 		' password and both flags off.
-		Print(strFile, AppState.GhostscriptNative.ArgumentText, strPrinter, 1, 0, 0, "", False, False)
+		Print(strFile, AppState.GhostscriptNative.GhostScriptFilePath, strPrinter, 1, 0, 0, "", False, False)
 	End Sub
 	
 	Public Sub Print(ByVal strFile As String, ByVal strGhostScriptPath As String)
@@ -609,69 +609,69 @@ Partial Public NotInheritable Class PDFCreate
 	''' are left unchanged.
 	''' </summary>
 	Public Sub ResetPDFProperties()
-		AppState.GhostscriptNative.ExitCode = 0
-		AppState.GhostscriptNative.InputText = String.Empty
-		AppState.GhostscriptNative.ErrorText = String.Empty
-		AppState.GhostscriptNative.ResultCode = 0
+		AppState.GhostscriptNative.PDFVersion = 0
+		AppState.GhostscriptNative.PDFPassword = String.Empty
+		AppState.GhostscriptNative.PDFOwnerPassword = String.Empty
+		AppState.GhostscriptNative.PDFPermissions = 0
 	End Sub
 	
 	''' <summary>
-	''' The user password is held in AppState.GhostscriptNative.InputText, not in this instance.
+	''' The user password is held in AppState.GhostscriptNative.PDFPassword, not in this instance.
 	''' </summary>
 	Public Property PDFPassword() As String
 		Get
-			PDFPassword = AppState.GhostscriptNative.InputText
+			PDFPassword = AppState.GhostscriptNative.PDFPassword
 		End Get
 		Set(ByVal Value As String)
-			AppState.GhostscriptNative.InputText = Value
+			AppState.GhostscriptNative.PDFPassword = Value
 		End Set
 	End Property
 	
 	''' <summary>
-	''' The owner password is held in AppState.GhostscriptNative.ErrorText.
+	''' The owner password is held in AppState.GhostscriptNative.PDFOwnerPassword.
 	''' </summary>
 	Public Property PDFOwnerPassword() As String
 		Get
-			PDFOwnerPassword = AppState.GhostscriptNative.ErrorText
+			PDFOwnerPassword = AppState.GhostscriptNative.PDFOwnerPassword
 		End Get
 		Set(ByVal Value As String)
-			AppState.GhostscriptNative.ErrorText = Value
+			AppState.GhostscriptNative.PDFOwnerPassword = Value
 		End Set
 	End Property
 	
 	''' <summary>
-	''' Permissions are held in AppState.GhostscriptNative.ResultCode and read 0 after
+	''' Permissions are held in AppState.GhostscriptNative.PDFPermissions and read 0 after
 	''' ResetPDFProperties.
 	''' </summary>
 	Public Property PDFPermissions() As Integer
 		Get
-			PDFPermissions = AppState.GhostscriptNative.ResultCode
+			PDFPermissions = AppState.GhostscriptNative.PDFPermissions
 		End Get
 		Set(ByVal Value As Integer)
-			AppState.GhostscriptNative.ResultCode = Value
+			AppState.GhostscriptNative.PDFPermissions = Value
 		End Set
 	End Property
 	
 	''' <summary>
-	''' The version is held in AppState.GhostscriptNative.ExitCode. A stored number outside the enum
-	''' is returned as an undefined PDFVersionType value rather than raising an error.
+	''' The version is held in AppState.GhostscriptNative.PDFVersion. A stored number outside the
+	''' enum is returned as an undefined PDFVersionType value rather than raising an error.
 	''' </summary>
 	Public Property PDFVersion() As PDFVersionType
 		Get
-			PDFVersion = CType(AppState.GhostscriptNative.ExitCode, PDFVersionType)
+			PDFVersion = CType(AppState.GhostscriptNative.PDFVersion, PDFVersionType)
 		End Get
 		Set(ByVal Value As PDFVersionType)
-			AppState.GhostscriptNative.ExitCode = Value
+			AppState.GhostscriptNative.PDFVersion = Value
 		End Set
 	End Property
 	
 	''' <summary>
-	''' Stored in AppState.GhostscriptNative.OutputBuffer. A value set through this setter is always
+	''' Stored in AppState.GhostscriptNative.TempFilePath. A value set through this setter is always
 	''' stored with a trailing backslash.
 	''' </summary>
 	Public Property TempFilePath() As String
 		Get
-			TempFilePath = AppState.GhostscriptNative.OutputBuffer
+			TempFilePath = AppState.GhostscriptNative.TempFilePath
 		End Get
 		Set(ByVal Value As String)
 			' Any failure, such as an empty or invalid path or no write access, is ignored, and
@@ -682,22 +682,22 @@ Partial Public NotInheritable Class PDFCreate
 				' nothing if the directory already exists.
 				Directory.CreateDirectory(tp)
 				If Right(Value, 1) <> StringUtil.DecodeBase64Unicode("XAA=") Then Value = Value & StringUtil.DecodeBase64Unicode("XAA=")
-				AppState.GhostscriptNative.OutputBuffer = Value
+				AppState.GhostscriptNative.TempFilePath = Value
 			Catch
 			End Try
 		End Set
 	End Property
 	
 	''' <summary>
-	''' Stored in AppState.GhostscriptNative.ArgumentText. The one-argument Print overload uses this
-	''' value as its Ghostscript path.
+	''' Stored in AppState.GhostscriptNative.GhostScriptFilePath. The one-argument Print overload
+	''' uses this value as its Ghostscript path.
 	''' </summary>
 	Public Property GhostScriptFilePath() As String
 		Get
-			GhostScriptFilePath = AppState.GhostscriptNative.ArgumentText
+			GhostScriptFilePath = AppState.GhostscriptNative.GhostScriptFilePath
 		End Get
 		Set(ByVal Value As String)
-			AppState.GhostscriptNative.ArgumentText = Value
+			AppState.GhostscriptNative.GhostScriptFilePath = Value
 		End Set
 	End Property
 	
