@@ -56,9 +56,7 @@ Partial Module GhostscriptNative
     Private Declare Function GsapiExit Lib "gsdll32.dll" Alias "gsapi_exit" (ByVal instance As IntPtr) As Integer
 
     Private Function StdioProxy(ByVal instance As IntPtr, ByVal buffer As IntPtr, ByVal length As Integer) As Integer
-        Dim result As Integer
-        result = HandleStdio(instance, buffer, length)
-        Return result
+        Return HandleStdio(instance, buffer, length)
     End Function
 End Module
 End Namespace

@@ -677,10 +677,9 @@ Partial Public NotInheritable Class PDFCreate
 			' Any failure, such as an empty or invalid path or no write access, is ignored, and
 			' the previous value stays in place.
 			Try
-				Dim tp As String = Value
 				' The directory is created before the value is stored. CreateDirectory does
 				' nothing if the directory already exists.
-				Directory.CreateDirectory(tp)
+				Directory.CreateDirectory(Value)
 				If Right(Value, 1) <> StringUtil.DecodeBase64Unicode("XAA=") Then Value = Value & StringUtil.DecodeBase64Unicode("XAA=")
 				AppState.GhostscriptNative.TempFilePath = Value
 			Catch
