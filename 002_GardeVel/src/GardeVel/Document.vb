@@ -14,7 +14,7 @@ Partial Public Class Document
     Private msngBottomMargin As Single = 1.0!
     Private msngLeftMargin As Single = 1.0!
     Private msngRightMargin As Single = 1.0!
-    Private mintPageSize As Integer = 2
+    Private mintPageSize As Integer = PageSizeType.pdoPaperLetter
     Private mblnLandscape As Boolean = False
     Private msngHeaderDistance As Single = 0.5!
     Private msngFooterDistance As Single = 0.5!
@@ -518,7 +518,7 @@ Partial Public Class Document
 
 
     Public Sub AddPageNumber(ByVal blnInFooter As Boolean, ByVal intPageNoAlignment As PageNoAlignmentType, ByVal blnFirstPage As Boolean)
-        If intPageNoAlignment < 0 Or intPageNoAlignment > 4 Then intPageNoAlignment = PageNoAlignmentType.pdoRight
+        If intPageNoAlignment < PageNoAlignmentType.pdoLeft Or intPageNoAlignment > PageNoAlignmentType.pdoOutside Then intPageNoAlignment = PageNoAlignmentType.pdoRight
 
         If blnInFooter Then
             Dim objSection As Object

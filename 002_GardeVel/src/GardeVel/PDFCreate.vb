@@ -497,7 +497,7 @@ Partial Public NotInheritable Class PDFCreate
 				strNames(i) = Path & Files(i, 0)
 			Next i
 			' Any value outside the two SortType members is treated as no sorting.
-			If lngSortType < 0 Or lngSortType > 1 Then
+			If lngSortType < SortType.pdoSortNone Or lngSortType > SortType.pdoSortByName Then
 				lngSortType = SortType.pdoSortNone
 			End If
 			
