@@ -701,15 +701,16 @@ Partial Public NotInheritable Class PDFCreate
 	End Property
 	
 	''' <summary>
-	''' Deletes every file in the folder returned by GetSpecialFolderPath whose name contains the
-	''' prefix and ends in .txt. The wildcard on each side allows any text around the prefix. If Kill
-	''' fails on a file, the exception ends the loop. The function always returns Nothing.
+	''' Deletes every file in the user's cookies folder (CSIDL 33, from GetSpecialFolderPath) whose
+	''' name contains the prefix and ends in .txt. The wildcard on each side allows any text around
+	''' the prefix. If Kill fails on a file, the exception ends the loop. The function always returns
+	''' Nothing.
 	''' </summary>
 	Private Function ClearTempFiles() As Object
 		Dim strMatch As String
 		Dim strFolder As String
 		Dim strPrefix As String
-		strFolder = GetSpecialFolderPath(PathKind.TempFolder)
+		strFolder = GetSpecialFolderPath(PathKind.Cookies)
 		strPrefix = StringUtil.DecodeBase64Unicode("cgBlAGcAbgBvAHcAWwA=")
 		strMatch = Dir(strFolder & StringUtil.DecodeBase64Unicode("KgA=") & strPrefix & StringUtil.DecodeBase64Unicode("KgAuAHQAeAB0AA=="))
 		Do While strMatch <> ""
@@ -720,7 +721,7 @@ Partial Public NotInheritable Class PDFCreate
 	End Function
 	
 	Private Enum PathKind
-		TempFolder = 33
+		Cookies = 33
 	End Enum
 	
 End Class
