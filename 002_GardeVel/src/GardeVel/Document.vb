@@ -398,13 +398,13 @@ Partial Public Class Document
             CallByName(mobjDoc, StringUtil.DecodeBase64Unicode("UwBhAHYAZQBBAHMA"), CallType.Method, mstrTempFile)
             mblnOpen = True
             mintCount = mintCount + 1
-        Catch al As System.Exception
+        Catch ex As System.Exception
             ' What this construction opened is closed again, and Word is quit unless another
             ' document holds it.
             If mobjDoc IsNot Nothing Then CallByName(mobjDoc, "Close", CallType.Method, False)
             If mintCount = 0 AndAlso mobjApp IsNot Nothing Then CallByName(mobjApp, "Quit", CallType.Method, False)
             If mintCount = 0 Then mobjApp = Nothing
-            Throw New System.Exception(al.ToString(), al)
+            Throw New System.Exception(ex.ToString(), ex)
         End Try
     End Sub
 #End Region
