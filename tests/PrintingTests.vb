@@ -1,4 +1,4 @@
-' Issue 5: the image and text jobs (.NET printing) and the core's sender route.
+' The image and text jobs (.NET printing) and the core's sender route.
 Public Class PrintingTests
     Private Const Printer As String = "Generic PostScript Printer"
     Private Shared ReadOnly Samples As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "001_Demo", "samples"))
