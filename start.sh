@@ -5,12 +5,12 @@
 set -euo pipefail
 top=$(cd "$(dirname "$0")" && pwd)
 run=$(mkdir -p "${1:-$top/run}" && cd "${1:-$top/run}" && pwd)
-dotnet build "$top/001_Demo/src/Demo.vbproj" -nologo -v q
-app=$(sed -n 's/^[[:space:]]*AppPath = "\(.*\)"[[:space:]]*$/\1/p' "$top/001_Demo/src/Form1.vb")
-for f in "$top"/001_Demo/samples/*; do
+dotnet build "$top/Demo/src/Demo.vbproj" -nologo -v q
+app=$(sed -n 's/^[[:space:]]*AppPath = "\(.*\)"[[:space:]]*$/\1/p' "$top/Demo/src/Form1.vb")
+for f in "$top"/Demo/samples/*; do
   cp "$f" "$run/$app\\$(basename "$f")"
 done
 libgs=$(ldconfig -p | awk '/libgs\.so\.10 /{p = $NF} END {print p}')
 ln -sfn "$libgs" "$run/\\gsdll32.dll"
 cd "$run"
-exec mono "$top/001_Demo/src/bin/Debug/net48/Demo.exe"
+exec mono "$top/Demo/src/bin/Debug/net48/Demo.exe"

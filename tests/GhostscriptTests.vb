@@ -60,7 +60,7 @@ Public Class GhostscriptTests
     <Fact>
     Public Sub GetTotalPagesCountsEncryptedPDFOnlyWithItsPassword()
         Dim oPDF As New PDFCreate
-        Assert.Equal(1, oPDF.GetTotalPages(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../001_Demo/samples/pdfcnet.pdf")))
+        Assert.Equal(1, oPDF.GetTotalPages(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../Demo/samples/pdfcnet.pdf")))
         oPDF.PDFPassword = "secret"
         Try
             Assert.Equal(4, oPDF.CreatePDFfromPS(F("enc.pdf"), MakePS("E", 4)))

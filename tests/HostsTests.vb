@@ -5,7 +5,7 @@ Public Class HostsTests
     Private ReadOnly oPDF As New PDFCreate
 
     Private Shared Function Sample(ByVal strName As String) As String
-        Return IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../001_Demo/samples", strName))
+        Return IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../Demo/samples", strName))
     End Function
 
     Private Function Pdf(ByVal strName As String) As String

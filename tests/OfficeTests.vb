@@ -4,7 +4,7 @@
 
 Public Class OfficeTests
     Private Const Printer As String = "Generic PostScript Printer"
-    Private ReadOnly Samples As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "001_Demo", "samples"))
+    Private ReadOnly Samples As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "Demo", "samples"))
     Private ReadOnly Work As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "OfficeTests")).FullName
     Private ReadOnly oPDF As New GardeVel.PDFCreate
 

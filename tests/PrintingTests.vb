@@ -1,7 +1,7 @@
 ' The image and text jobs (.NET printing) and the core's sender route.
 Public Class PrintingTests
     Private Const Printer As String = "Generic PostScript Printer"
-    Private Shared ReadOnly Samples As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "001_Demo", "samples"))
+    Private Shared ReadOnly Samples As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "Demo", "samples"))
 
     Private Shared Function TempFile(ByVal strExt As String) As String
         Return IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & strExt)
